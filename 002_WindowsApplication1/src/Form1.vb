@@ -359,6 +359,13 @@ Public Class Form1
         Dim cont As Integer = 0
         Dim numero As String = 0
 
+        ' Line 1 holds the connection string after its colon, as in 001's ConfiguracionVBnetCX.txt.
+        For Each linea As String In File.ReadAllLines(myFilePath)
+            cont = cont + 1
+            If cont = 1 Then numero = linea.Split(":")(1)
+        Next
+        connectionString = numero
+
         ' imprimir needs the connection opened here. A failed open is only reported by a message.
         ConexionBD()
         imprimir()
