@@ -192,6 +192,10 @@ Public Class Form1
                                            Dim stringFormat As New StringFormat()
                                            stringFormat.LineAlignment = StringAlignment.Near
                                            stringFormat.Alignment = StringAlignment.Near
+                                           ' Under Mono, libgdiplus puts the clip of a layout rectangle in the wrong place on a
+                                           ' printer page (unit Display) and the text is lost. The rectangle is already the
+                                           ' measured size of the text, so drawing it unclipped gives the same page.
+                                           stringFormat.FormatFlags = StringFormatFlags.NoClip
 
                                            ' Dividir el texto en líneas
                                            Dim lines() As String = text.Split({Environment.NewLine}, StringSplitOptions.None)
