@@ -10,6 +10,7 @@ Imports Xunit
 ''' </summary>
 Public Class Form1Tests
     Implements IDisposable
+
     Private Shared ReadOnly Folder As String = Path.GetDirectoryName(GetType(Form1).Assembly.Location)
     Private Shared ReadOnly Settings As String = Path.Combine(Folder, "ConfiguracionVBnetCX.txt")
     Private Shared ReadOnly Positions As String() = {"startXT", "startYT", "startX2T", "startY2T", "startX3T", "startY3T", "startX4T", "startY4T", "startX7T", "startY7T", "startX5T", "startY5T", "startX6T", "startY6T"}
