@@ -14,7 +14,7 @@ Public Class Form1Tests
     Private Shared ReadOnly Folder As String = Path.GetDirectoryName(GetType(Form1).Assembly.Location)
     Private Shared ReadOnly Settings As String = Path.Combine(Folder, "ConfiguracionVBnetCX.txt")
     Private Shared ReadOnly Positions As String() = {"startXT", "startYT", "startX2T", "startY2T", "startX3T", "startY3T", "startX4T", "startY4T", "startX7T", "startY7T", "startX5T", "startY5T", "startX6T", "startY6T"}
-    Private Const Cheques As String = "C:\Dorrolor\Millenium\Formato\Cheque\cheques.txt"
+    Private Const Cheques As String = "C:/Dorrolor/Millenium/Formato/Cheque/cheques.txt"
     Private Const Words As String = "DOS MILLONES QUINIENTOS CUARENTA Y SIETE MIL OCHOCIENTOS NOVENTA Y NUEVE Y 99/100 SOLES"
     Private Shared ReadOnly Sample As String() = {
         "1;15;12;2026;BCP;4501;191;1500.00;Juan Perez;MIL QUINIENTOS Y 00/100 SOLES",
