@@ -45,6 +45,16 @@ Public Class Form1Tests
         Return Messages(Sub() CType(form.Controls(button), Button).PerformClick())
     End Function
 
+    ''' <summary>One new page per row, in print order, each holding its text, and every row printed (status 1).</summary>
+    Private Shared Sub AssertPrinted(before As String(), ParamArray texts() As String)
+        Dim pages = NewPdfTexts(before, texts.Length)
+        Assert.Equal(texts.Length, pages.Count)
+        For i = 0 To texts.Length - 1
+            Assert.Contains(texts(i), pages(i))
+        Next
+        Assert.All(Rows(), Sub(row) Assert.Equal(1, row(24)))
+    End Sub
+
     ''' <summary>Runs the action with line index of the settings file replaced, then puts the file back.</summary>
     Private Shared Sub WithSettingsLine(index As Integer, line As String, action As Action)
         Dim original = File.ReadAllLines(Settings)
@@ -97,12 +107,7 @@ Public Class Form1Tests
             Click(form, "AddRecordIni")
             Assert.Equal({"Impresiones terminadas"}, Click(form, "Ejecutar"))
         End Using
-        Dim pages = NewPdfTexts(before, 3)
-        Assert.Equal(3, pages.Count)
-        Assert.Contains("Juan Perez", pages(0))
-        Assert.Contains("Ana Soto", pages(1))
-        Assert.Contains("99/100 soles", pages(2))
-        Assert.All(Rows(), Sub(row) Assert.Equal(1, row(24)))
+        AssertPrinted(before, "Juan Perez", "Ana Soto", "99/100 soles")
     End Sub
 
     <Fact>
@@ -121,12 +126,7 @@ Public Class Form1Tests
                     Assert.True(ended)
                 End Using
             End Sub)
-        Dim pages = NewPdfTexts(before, 3)
-        Assert.Equal(3, pages.Count)
-        Assert.Contains("1500.00", pages(0))
-        Assert.Contains("250.50", pages(1))
-        Assert.Contains("2547899.99", pages(2))
-        Assert.All(Rows(), Sub(row) Assert.Equal(1, row(24)))
+        AssertPrinted(before, "1500.00", "250.50", "2547899.99")
     End Sub
 
     <Fact>
