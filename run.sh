@@ -16,9 +16,13 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null; then
     until (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null; do sleep 0.5; done
 fi
 
-if [ -z "${DISPLAY:-}" ]; then
-    export DISPLAY=:99
-    [ -e /tmp/.X11-unix/X99 ] || { Xvfb :99 -screen 0 1280x1024x24 > /dev/null 2>&1 & sleep 2; }
+# An X display: the one given, else the Xvfb an earlier run started, else a new Xvfb.
+[ -n "${DISPLAY:-}" ] || export DISPLAY=:$(cat run/display 2> /dev/null)
+if ! xdotool getdisplaygeometry > /dev/null 2>&1; then
+    rm -f run/display
+    Xvfb -displayfd 3 -screen 0 1280x1024x24 3> run/display > /dev/null 2>&1 &
+    until [ -s run/display ]; do kill -0 $!; sleep 0.2; done
+    export DISPLAY=:$(cat run/display)
 fi
 
 if ! lpstat -p PDF > /dev/null 2>&1; then
