@@ -21,7 +21,8 @@ fi
 if ! xdotool getdisplaygeometry > /dev/null 2>&1; then
     rm -f run/display
     Xvfb -displayfd 3 -screen 0 1280x1024x24 3> run/display > /dev/null 2>&1 &
-    until [ -s run/display ]; do kill -0 $!; sleep 0.2; done
+    until [ -s run/display ] && DISPLAY=:$(cat run/display) xdotool getdisplaygeometry > /dev/null 2>&1
+    do kill -0 $!; sleep 0.2; done
     export DISPLAY=:$(cat run/display)
 fi
 
