@@ -398,9 +398,10 @@ Public Class Form1
 
 
             End While
-            strDRU.Close()
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+        Finally
+            strDRU.Close()
         End Try
 
     End Sub
