@@ -105,6 +105,7 @@ Public Class Form1
         Dim StartConsulta As String = "SELECT TOP (1) UsuId, NroHoja, Contador, startXT, startYT, startX2T, startY2T, startX3T, startY3T, startX4T, startY4T, startX7T, startY7T, startX5T, startY5T, startX6T, startY6T, txtInput, txtInput21, txtInput22, txtInput23, txtInput4, txtInput3, txtInput31, status FROM POSICIONIMPRESION where status = 0 ORDER BY NroHoja, Contador"
         Dim cmdFxin As New SqlCommand(StartConsulta, connection)
         Dim reader = cmdFxin.ExecuteReader()
+        Dim pendiente As Boolean = reader.HasRows
 
         While reader.Read()
             ' Acceder a las columnas por su nombre
@@ -152,6 +153,8 @@ Public Class Form1
         ' SqlConnection can only have one open reader unless multiple active result sets are
         ' enabled.
         reader.Close()
+        ' Without a pending row there is no page to print and no row to mark printed.
+        If Not pendiente Then Return
 
         printDoc.PrinterSettings.Copies() = 1
         printDoc.Print()

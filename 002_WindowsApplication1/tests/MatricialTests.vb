@@ -23,8 +23,10 @@ Public Class MatricialTests
         Run(Path.Combine(Folder, "Matricial.exe"), "")
         Assert.Equal({0, 1}, Query(Database, "SELECT status FROM POSICIONIMPRESION WHERE UsuId = @p0 ORDER BY NroHoja DESC", 6).Select(Function(row) row(0)))
         Run(Path.Combine(Folder, "Matricial.exe"), "")
+        ' Nothing is pending now, so a third run prints no page.
+        Run(Path.Combine(Folder, "Matricial.exe"), "")
 
-        Dim pages = NewPdfTexts(before, 2)
+        Dim pages = NewPdfTexts(before, 3)
         Assert.Equal(2, pages.Count)
         Assert.Contains("250.50", pages(0))
         Assert.Contains("Ana Soto", pages(0))
