@@ -29,7 +29,7 @@ fi
 if ! lpstat -p PDF > /dev/null 2>&1; then
     pgrep -x cupsd > /dev/null || cupsd
     until lpstat -r 2>/dev/null | grep -q "is running"; do sleep 0.5; done
-    # Mono draws a printer page's Display units as points, so the cheque needs a page wider than A4.
+    # Mono draws each unit of a printer page as a point, so the cheque needs a page wider than A4.
     lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E -o PageSize=Ledger 2> /dev/null
     lpadmin -d PDF
 fi

@@ -185,6 +185,10 @@ Public Class Form1
         ' attached handler draws when printDoc.Print raises PrintPage, so all fields end up on the
         ' same page. Handlers are never removed.
         AddHandler printDoc.PrintPage, Sub(sender, e)
+                                           ' MmToPixels counts 96 units to the inch, as on screen, but a printer page counts
+                                           ' in 1/100 inch (Display), so the page is set to 1/96 inch.
+                                           e.Graphics.PageUnit = GraphicsUnit.Inch
+                                           e.Graphics.PageScale = 1 / 96.0F
                                            ' Crear una fuente con el nombre y tamaño especificados
                                            Dim font As New Font(fontName, fontSize)
                                            ' Crear un objeto SolidBrush para establecer el color del texto
@@ -196,7 +200,7 @@ Public Class Form1
                                            stringFormat.LineAlignment = StringAlignment.Near
                                            stringFormat.Alignment = StringAlignment.Near
                                            ' Under Mono, libgdiplus puts the clip of a layout rectangle in the wrong place on a
-                                           ' printer page (unit Display) and the text is lost. The rectangle is already the
+                                           ' printer page and the text is lost. The rectangle is already the
                                            ' measured size of the text, so drawing it unclipped gives the same page.
                                            stringFormat.FormatFlags = StringFormatFlags.NoClip
 
