@@ -377,7 +377,7 @@ Public Class Form1
         Next
         connectionString = numero
 
-        ' imprimir needs the connection opened here. A failed open is only reported by a message.
+        ' imprimir needs the connection opened here. A failed open is reported and ends the program.
         ConexionBD()
         imprimir()
 
@@ -393,6 +393,7 @@ Public Class Form1
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+            End
         End Try
     End Sub
 
