@@ -11,8 +11,7 @@ Public Class Form1
         Return mm * 3.7795275591
     End Function
     ''' <summary>
-    ''' Every preview call draws on this same bitmap without clearing it, so repeated previews
-    ''' overlay earlier text.
+    ''' Every preview draws its fields on this same bitmap, which MostrarPictureBox clears first.
     ''' </summary>
     Private bmp As New Bitmap(803, 287)
     Private printDoc As New PrintDocument()
@@ -235,6 +234,9 @@ Public Class Form1
     ''' </summary>
     Public Sub MostrarPictureBox(ByVal startXP, ByVal startYP, ByVal startX2P, ByVal startY2P, ByVal startX3P, ByVal startY3P, ByVal startX4P, ByVal startY4P, ByVal startX7P, ByVal startY7P, ByVal startX5P, ByVal startY5P, ByVal startX6P, ByVal startY6P)
 
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.Transparent)
+        End Using
         Dim text As String = Me.txtInput.Text
         Dim startX As Single = startXP
         Dim startY As Single = startYP
