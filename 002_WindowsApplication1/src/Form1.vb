@@ -68,6 +68,9 @@ Public Class Form1
                 ' Actualizar la posición vertical para la siguiente línea
                 currentY += textSize.Height + lineSpacing
             Next
+            font.Dispose()
+            brush.Dispose()
+            stringFormat.Dispose()
         End Using
 
         ' Asignar el Bitmap como imagen de PictureBox
