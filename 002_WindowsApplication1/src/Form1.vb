@@ -202,8 +202,8 @@ Public Class Form1
                                            stringFormat.LineAlignment = StringAlignment.Near
                                            stringFormat.Alignment = StringAlignment.Near
                                            ' Under Mono, libgdiplus puts the clip of a layout rectangle in the wrong place on a
-                                           ' printer page and the text is lost. The rectangle is already the
-                                           ' measured size of the text, so drawing it unclipped gives the same page.
+                                           ' printer page and the text is lost. The rectangle is already the measured size of
+                                           ' the text, so drawing it unclipped gives the same page.
                                            stringFormat.FormatFlags = StringFormatFlags.NoClip
 
                                            ' Dividir el texto en líneas
