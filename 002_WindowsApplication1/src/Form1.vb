@@ -158,7 +158,7 @@ Public Class Form1
         ' Without a pending row there is no page to print and no row to mark printed.
         If Not pendiente Then Return
 
-        printDoc.PrinterSettings.Copies() = 1
+        printDoc.PrinterSettings.Copies = 1
         printDoc.Print()
         ' Print runs before the status update. If Print throws, the row keeps status 0 and the
         ' same cheque is selected first on the next run.
