@@ -27,7 +27,7 @@ Public Class Form1
     Dim dia As String
     Dim mes As String
     Dim anhio As String
-    Dim benediciario As String
+    Dim beneficiario As String
     Dim montoText1 As String
     Dim montoText2 As String
     Dim ModoVentana As String

@@ -25,7 +25,7 @@ Public Class Form1
     Private dia As String
     Private mes As String
     Private anhio As String
-    Private benediciario As String
+    Private beneficiario As String
     Private montoText1 As String
     Private montoText2 As String
 
@@ -131,7 +131,7 @@ Public Class Form1
             dia = ""
             mes = ""
             anhio = ""
-            benediciario = ""
+            beneficiario = ""
             montoText1 = ""
             montoText2 = ""
 
@@ -139,7 +139,7 @@ Public Class Form1
             dia = reader("txtInput21").ToString()
             mes = reader("txtInput22").ToString()
             anhio = reader("txtInput23").ToString()
-            benediciario = reader("txtInput4").ToString()
+            beneficiario = reader("txtInput4").ToString()
             montoText1 = reader("txtInput3").ToString()
             montoText2 = reader("txtInput31").ToString()
 
@@ -336,7 +336,7 @@ Public Class Form1
         Dim text4 As String = anhio
         PrintText(text4, startX4, startY4, fontName4, fontSize4, lineSpacingMm4)
 
-        Dim text7 As String = benediciario
+        Dim text7 As String = beneficiario
         Dim startX7 As Single = startX7P
         Dim startY7 As Single = startY7P
         Dim fontName7 As String = "Arial"
