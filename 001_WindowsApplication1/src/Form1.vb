@@ -178,8 +178,6 @@ Public Class Form1
         Dim query As String = ("INSERT INTO POSICIONIMPRESION (UsuId, NroHoja, Contador, startXT, startYT, startX2T, startY2T, startX3T, startY3T, startX4T, startY4T, startX7T, startY7T, startX5T, startY5T, startX6T, startY6T, txtInput, txtInput21, txtInput22, txtInput23, txtInput4, txtInput3, txtInput31,status) VALUES (@UsuId, @NroHoja, @Contador, @startXT, @startYT, @startX2T, @startY2T, @startX3T, @startY3T, @startX4T, @startY4T, @startX7T, @startY7T, @startX5T, @startY5T, @startX6T, @startY6T,@txtInput, @txtInput21, @txtInput22, @txtInput23, @txtInput4, @txtInput3, @txtInput31, @status)")
         Dim resultado As String
 
-        Dim texto As String
-
         Dim linea As String
         Dim RutaCheque As String
         Dim NombreArchivo As String
@@ -197,12 +195,11 @@ Public Class Form1
 
         'Cheques
         For Each linea In File.ReadAllLines(filePath)
-            texto = linea
-            Dim switchOp As String() = texto.Split(";")
+            Dim campos As String() = linea.Split(";")
 
             ' A first field of 1 starts a new cheque. The count advances outside the Try, so a
             ' rejected line still uses up its offset.
-            If (Val(switchOp(0)) = 1) Then
+            If (Val(campos(0)) = 1) Then
                 ContCheques = ContCheques + 1
                 If (ContCheques = 1) Then
 
@@ -219,7 +216,7 @@ Public Class Form1
                 Dim txtInput3 As String = ""
 
                 Dim txtInput31 As String = ""
-                TextMontoCheque = switchOp(9).Trim
+                TextMontoCheque = campos(9).Trim
                 ' The result lands in the TextMontoCheque field, not in the argument, so the next
                 ' line must read the field after this call.
                 convertirMayMin(TextMontoCheque)
@@ -231,12 +228,12 @@ Public Class Form1
                     txtInput31 = ""
                 End If
 
-                Dim texAno As String = switchOp(3)
+                Dim texAno As String = campos(3)
                 ' Drops the first two characters, so a four-digit year becomes two digits; a value
                 ' shorter than two characters throws.
                 texAno = texAno.Substring(2)
 
-                Dim textTxtInput As String = " " & switchOp(7).ToString.Trim
+                Dim textTxtInput As String = " " & campos(7).ToString.Trim
                 ' Right-aligns the amount to 20 characters, since the loop runs contLong + 1
                 ' times. "1500.00" is 8 long with its leading space, contLong is 11, and 12 spaces
                 ' are added. A value already 20 or more long is left as is.
@@ -250,7 +247,7 @@ Public Class Form1
 
                 cmd3.Parameters.AddWithValue("@UsuId", Val(UsuId))
                 cmd3.Parameters.AddWithValue("@NroHoja", Val(ContCheques))
-                cmd3.Parameters.AddWithValue("@Contador", Val(switchOp(0)))
+                cmd3.Parameters.AddWithValue("@Contador", Val(campos(0)))
                 cmd3.Parameters.AddWithValue("@startXT", Val(startXT))
                 cmd3.Parameters.AddWithValue("@startYT", Val(startYT) + interlineado) 'Linea
                 cmd3.Parameters.AddWithValue("@startX2T", Val(startX2T))
@@ -267,10 +264,10 @@ Public Class Form1
                 cmd3.Parameters.AddWithValue("@startY6T", Val(startY6T) + interlineado)
 
                 cmd3.Parameters.AddWithValue("@txtInput", textTxtInput)
-                cmd3.Parameters.AddWithValue("@txtInput21", Val(switchOp(1)))
-                cmd3.Parameters.AddWithValue("@txtInput22", Val(switchOp(2)))
+                cmd3.Parameters.AddWithValue("@txtInput21", Val(campos(1)))
+                cmd3.Parameters.AddWithValue("@txtInput22", Val(campos(2)))
                 cmd3.Parameters.AddWithValue("@txtInput23", Val(texAno))
-                cmd3.Parameters.AddWithValue("@txtInput4", switchOp(8))
+                cmd3.Parameters.AddWithValue("@txtInput4", campos(8))
                 cmd3.Parameters.AddWithValue("@txtInput3", txtInput3)
                 cmd3.Parameters.AddWithValue("@txtInput31", txtInput31)
                 cmd3.Parameters.AddWithValue("@status", 0)
