@@ -233,7 +233,7 @@ Public Class Form1
                 ' shorter than two characters throws.
                 texAno = texAno.Substring(2)
 
-                Dim textTxtInput As String = " " & campos(7).ToString.Trim
+                Dim textTxtInput As String = " " & campos(7).Trim
                 ' Right-aligns the amount to 20 characters, since the loop runs contLong + 1
                 ' times. "1500.00" is 8 long with its leading space, contLong is 11, and 12 spaces
                 ' are added. A value already 20 or more long is left as is.
@@ -246,7 +246,7 @@ Public Class Form1
                 Dim cmd3 As New SqlCommand(query, connection)
 
                 cmd3.Parameters.AddWithValue("@UsuId", Val(UsuId))
-                cmd3.Parameters.AddWithValue("@NroHoja", Val(ContCheques))
+                cmd3.Parameters.AddWithValue("@NroHoja", ContCheques)
                 cmd3.Parameters.AddWithValue("@Contador", Val(campos(0)))
                 cmd3.Parameters.AddWithValue("@startXT", Val(startXT))
                 cmd3.Parameters.AddWithValue("@startYT", Val(startYT) + interlineado) 'Linea

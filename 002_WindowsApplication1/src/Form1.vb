@@ -111,21 +111,21 @@ Public Class Form1
 
         While reader.Read()
             ' Acceder a las columnas por su nombre
-            ContadorX = reader("Contador").ToString()
-            Dim startXT As Integer = reader("startXT").ToString()
-            Dim startYT As Integer = reader("startYT").ToString()
-            Dim startX2T As Integer = reader("startX2T").ToString()
-            Dim startY2T As Integer = reader("startY2T").ToString()
-            Dim startX3T As Integer = reader("startX3T").ToString()
-            Dim startY3T As Integer = reader("startY3T").ToString()
-            Dim startX4T As Integer = reader("startX4T").ToString()
-            Dim startY4T As Integer = reader("startY4T").ToString()
-            Dim startX7T As Integer = reader("startX7T").ToString()
-            Dim startY7T As Integer = reader("startY7T").ToString()
-            Dim startX5T As Integer = reader("startX5T").ToString()
-            Dim startY5T As Integer = reader("startY5T").ToString()
-            Dim startX6T As Integer = reader("startX6T").ToString()
-            Dim startY6T As Integer = reader("startY6T").ToString()
+            ContadorX = reader("Contador")
+            Dim startXT As Integer = reader("startXT")
+            Dim startYT As Integer = reader("startYT")
+            Dim startX2T As Integer = reader("startX2T")
+            Dim startY2T As Integer = reader("startY2T")
+            Dim startX3T As Integer = reader("startX3T")
+            Dim startY3T As Integer = reader("startY3T")
+            Dim startX4T As Integer = reader("startX4T")
+            Dim startY4T As Integer = reader("startY4T")
+            Dim startX7T As Integer = reader("startX7T")
+            Dim startY7T As Integer = reader("startY7T")
+            Dim startX5T As Integer = reader("startX5T")
+            Dim startY5T As Integer = reader("startY5T")
+            Dim startX6T As Integer = reader("startX6T")
+            Dim startY6T As Integer = reader("startY6T")
 
             monto = ""
             dia = ""
@@ -148,7 +148,7 @@ Public Class Form1
             DatosParaImprimir(startXT, startYT, startX2T, startY2T, startX3T, startY3T, startX4T, startY4T, startX7T, startY7T, startX5T, startY5T, startX6T, startY6T)
 
             ' NroHojaX and ContadorX keep the key of the row just read, for UpdateRecord.
-            NroHojaX = reader("NroHoja").ToString()
+            NroHojaX = reader("NroHoja")
 
         End While
         ' The reader must be closed before UpdateRecord runs on the same connection, because a
@@ -461,7 +461,7 @@ Public Class Form1
 
                 Dim command As New SqlCommand(query, connection)
                 command.Parameters.AddWithValue("@UsuId", Val(UsuId))
-                command.Parameters.AddWithValue("@NroHoja", Val(hoja))
+                command.Parameters.AddWithValue("@NroHoja", hoja)
                 command.Parameters.AddWithValue("@Contador", Val(campos(0)))
                 command.Parameters.AddWithValue("@startXT", Val(startXT))
                 command.Parameters.AddWithValue("@startYT", Val(startYT) + (CeroA))
