@@ -105,8 +105,8 @@ Public Class Form1
         ' TOP (1) with this ORDER BY makes the loop run at most once, on the lowest NroHoja and
         ' then the lowest Contador still at status 0.
         Dim StartConsulta As String = "SELECT TOP (1) UsuId, NroHoja, Contador, startXT, startYT, startX2T, startY2T, startX3T, startY3T, startX4T, startY4T, startX7T, startY7T, startX5T, startY5T, startX6T, startY6T, txtInput, txtInput21, txtInput22, txtInput23, txtInput4, txtInput3, txtInput31, status FROM POSICIONIMPRESION where status = 0 ORDER BY NroHoja, Contador"
-        Dim cmdFxin As New SqlCommand(StartConsulta, connection)
-        Dim reader = cmdFxin.ExecuteReader()
+        Dim cmd As New SqlCommand(StartConsulta, connection)
+        Dim reader = cmd.ExecuteReader()
         Dim pendiente As Boolean = reader.HasRows
 
         While reader.Read()
