@@ -373,14 +373,12 @@ Public Class Form1
         Dim myFilePath As String = System.IO.Path.Combine(rutaBase, "ConfiguracionVBnet.txt")
 
         Dim cont As Integer = 0
-        Dim numero As String = 0
 
         ' Line 1 holds the connection string after its colon, as in 001's ConfiguracionVBnetCX.txt.
         For Each linea As String In File.ReadAllLines(myFilePath)
             cont = cont + 1
-            If cont = 1 Then numero = linea.Split(":")(1)
+            If cont = 1 Then connectionString = linea.Split(":")(1)
         Next
-        connectionString = numero
 
         ' imprimir needs the connection opened here. A failed open is reported and ends the program.
         ConexionBD()
