@@ -409,30 +409,28 @@ Public Class Form1
 
         Dim query As String = "INSERT INTO POSICIONIMPRESION (UsuId, NroHoja, Contador, startXT, startYT, startX2T, startY2T, startX3T, startY3T, startX4T, startY4T, startX7T, startY7T, startX5T, startY5T, startX6T, startY6T, txtInput, txtInput21, txtInput22, txtInput23, txtInput4, txtInput3, txtInput31) VALUES (@UsuId, @NroHoja, @Contador, @startXT, @startYT, @startX2T, @startY2T, @startX3T, @startY3T, @startX4T, @startY4T, @startX7T, @startY7T, @startX5T, @startY5T, @startX6T, @startY6T,@txtInput, @txtInput21, @txtInput22, @txtInput23, @txtInput4, @txtInput3, @txtInput31)"
 
-        Dim rutainv As String = "C:\Starsoft\Millenium\Formato\Cheque\"
-        Dim rutafFileinv As String = System.IO.Path.Combine(rutainv, "cheques.txt")
+        Dim rutaCheque As String = "C:\Starsoft\Millenium\Formato\Cheque\"
+        Dim rutaArchivo As String = System.IO.Path.Combine(rutaCheque, "cheques.txt")
         Dim campos() As String
         Dim contadorSum As Integer = 0
-        Dim CeroA As Integer = 0
+        Dim interlineado As Integer = 0
         Dim hoja As Integer = 0
-        Dim [long] As Integer = 0
-        Dim lineas As String
+        Dim longitud As Integer = 0
         Dim TextoCortado1 As String
         Dim TextoCortado2 As String
         ' ReadAllLines is outside the Try, so a missing file aborts the whole load.
-        For Each line In File.ReadAllLines(rutafFileinv)
-            lineas = line
-            campos = lineas.Split(";")
-            ' A counter of 1 starts a new sheet. CeroA is 0 on the first sheet and grows by 1 on
-            ' each later one. For example, on the third sheet a Y of 12 is stored as 14 mm. Lines
+        For Each line In File.ReadAllLines(rutaArchivo)
+            campos = line.Split(";")
+            ' A counter of 1 starts a new sheet. interlineado is 0 on the first sheet and grows by 1
+            ' on each later one. For example, on the third sheet a Y of 12 is stored as 14 mm. Lines
             ' before the first counter 1 get hoja 0.
             If Val(campos(0)) = 1 Then
                 hoja = hoja + 1
 
                 If hoja = 1 Then
-                    CeroA = 0
+                    interlineado = 0
                 Else
-                    CeroA = CeroA + 1
+                    interlineado = interlineado + 1
                 End If
 
             End If
@@ -444,15 +442,14 @@ Public Class Form1
                 ' The amount in words is split at 80 characters. Up to 80 stay on the first line;
                 ' a 95-character text becomes 80 plus 15. The cut can fall inside a word.
                 If Len(campos(9).Trim) < 81 Then
-                    [long] = Len(campos(9).Trim)
+                    longitud = Len(campos(9).Trim)
                     TextoSum = campos(9).Trim
-                    TextoCortado1 = TextoSum.Substring(0, [long])
+                    TextoCortado1 = TextoSum.Substring(0, longitud)
                     TextoCortado2 = ""
 
                 Else
                     TextoSum = campos(9).Trim
                     TextoCortado1 = TextoSum.Substring(0, 80)
-                    TextoSum = campos(9).Trim
                     TextoCortado2 = TextoSum.Substring(80)
 
                 End If
@@ -462,19 +459,19 @@ Public Class Form1
                 command.Parameters.AddWithValue("@NroHoja", hoja)
                 command.Parameters.AddWithValue("@Contador", Val(campos(0)))
                 command.Parameters.AddWithValue("@startXT", Val(startXT))
-                command.Parameters.AddWithValue("@startYT", Val(startYT) + (CeroA))
+                command.Parameters.AddWithValue("@startYT", Val(startYT) + interlineado)
                 command.Parameters.AddWithValue("@startX2T", Val(startX2T))
-                command.Parameters.AddWithValue("@startY2T", Val(startY2T) + (CeroA))
+                command.Parameters.AddWithValue("@startY2T", Val(startY2T) + interlineado)
                 command.Parameters.AddWithValue("@startX3T", Val(startX3T))
-                command.Parameters.AddWithValue("@startY3T", Val(startY3T) + (CeroA))
+                command.Parameters.AddWithValue("@startY3T", Val(startY3T) + interlineado)
                 command.Parameters.AddWithValue("@startX4T", Val(startX4T))
-                command.Parameters.AddWithValue("@startY4T", Val(startY4T) + (CeroA))
+                command.Parameters.AddWithValue("@startY4T", Val(startY4T) + interlineado)
                 command.Parameters.AddWithValue("@startX7T", Val(startX7T))
-                command.Parameters.AddWithValue("@startY7T", Val(startY7T) + (CeroA))
+                command.Parameters.AddWithValue("@startY7T", Val(startY7T) + interlineado)
                 command.Parameters.AddWithValue("@startX5T", Val(startX5T))
-                command.Parameters.AddWithValue("@startY5T", Val(startY5T) + (CeroA))
+                command.Parameters.AddWithValue("@startY5T", Val(startY5T) + interlineado)
                 command.Parameters.AddWithValue("@startX6T", Val(startX6T))
-                command.Parameters.AddWithValue("@startY6T", Val(startY6T) + (CeroA))
+                command.Parameters.AddWithValue("@startY6T", Val(startY6T) + interlineado)
 
                 command.Parameters.AddWithValue("@txtInput", campos(7))
                 ' Val turns day, month and year into numbers, so a leading zero such as 03 is not
