@@ -44,7 +44,6 @@ Public Class Form1
         Dim DirectoryPath As String = My.Application.Info.DirectoryPath
         Dim filePath As String = Path.Combine(DirectoryPath, "ConfiguracionVBnetCX.txt")
         Dim contador As Integer = 0
-        Dim Conta As String = 0
 
         For Each lineaTexto As String In File.ReadAllLines(filePath)
             ' Only the text between the first and second colon is kept, so a value containing ':'
@@ -176,17 +175,14 @@ Public Class Form1
     Sub AddRecord(ByVal UsuId As String, ByVal NroHoja As String, ByVal Contador As String, ByVal startXT As String, ByVal startYT As String, ByVal startX2T As String, ByVal startY2T As String, ByVal startX3T As String, ByVal startY3T As String, ByVal startX4T As String, ByVal startY4T As String, ByVal startX7T As String, ByVal startY7T As String, ByVal startX5T As String, ByVal startY5T As String, ByVal startX6T As String, ByVal startY6T As String)
 
         Dim query As String = ("INSERT INTO POSICIONIMPRESION (UsuId, NroHoja, Contador, startXT, startYT, startX2T, startY2T, startX3T, startY3T, startX4T, startY4T, startX7T, startY7T, startX5T, startY5T, startX6T, startY6T, txtInput, txtInput21, txtInput22, txtInput23, txtInput4, txtInput3, txtInput31,status) VALUES (@UsuId, @NroHoja, @Contador, @startXT, @startYT, @startX2T, @startY2T, @startX3T, @startY3T, @startX4T, @startY4T, @startX7T, @startY7T, @startX5T, @startY5T, @startX6T, @startY6T,@txtInput, @txtInput21, @txtInput22, @txtInput23, @txtInput4, @txtInput3, @txtInput31, @status)")
-        Dim resultado As String
 
         Dim linea As String
         Dim RutaCheque As String
         Dim NombreArchivo As String
         Dim filePath As String
-        Dim contcheck As Integer = 0
         Dim interlineado As Integer = 0
 
         'Cheques cada 27 millimetro
-        Dim ContLinea As Integer = 0
         Dim ContCheques As Integer = 0
 
         RutaCheque = "C:\Dorrolor\Millenium\Formato\Cheque\"
@@ -380,9 +376,7 @@ Public Class Form1
         ' closed before the next query.
         Dim strDRU As SqlDataReader = cmdU.ExecuteReader()
 
-        Dim tiempo As Integer = 0
-
-        tiempo = 2000
+        Dim tiempo As Integer = 2000
         Try
             ' Row values are not read here and no arguments are passed. Each row only means one
             ' more start of Matricial.exe, followed by a 2-second wait on the UI thread.

@@ -412,7 +412,6 @@ Public Class Form1
         Dim rutaCheque As String = "C:\Starsoft\Millenium\Formato\Cheque\"
         Dim rutaArchivo As String = System.IO.Path.Combine(rutaCheque, "cheques.txt")
         Dim campos() As String
-        Dim contadorSum As Integer = 0
         Dim interlineado As Integer = 0
         Dim hoja As Integer = 0
         Dim longitud As Integer = 0
