@@ -295,7 +295,7 @@ Public Class Form1
     ''' <summary>
     ''' Wraps the text at spaces into two lines of at most 80 characters, returned through A and B.
     ''' </summary>
-    Function SepararTexto(ByVal texto As String, ByRef A As String, ByRef B As String)
+    Sub SepararTexto(ByVal texto As String, ByRef A As String, ByRef B As String)
         Dim palabras() As String = texto.Split(" ") ' Dividir en palabras
         A = "" : B = "" ' Limpiar las variables de salida
 
@@ -326,7 +326,7 @@ Public Class Form1
             B = lineaActual.Trim
 
         End If
-    End Function
+    End Sub
 
 
     ''' <summary>
